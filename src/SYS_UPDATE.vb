@@ -13,7 +13,7 @@ Public Class SYS_UPDATE
         Next
         Dim path As String = Application.StartupPath
         資料數 = 104
-        Target = "https://updates.example/ERP/TELROBEX/"
+        Target = If(Environment.GetEnvironmentVariable("SYS_UPDATE_TARGET"), "https://updates.example/ERP/TELROBEX/")
 
     End Sub
     Private Sub SYS_UPDATE_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
