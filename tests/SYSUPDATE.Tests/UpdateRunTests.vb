@@ -60,6 +60,7 @@ Public Class UpdateRunTests
             Assert.Equal("own " & name, File.ReadAllText(Path.Combine(Folder, name)))
         Next
         Dim fetched = Directory.GetFiles(Served, "*", SearchOption.AllDirectories).Where(Function(f) Not present.Contains(Path.GetFileName(f)))
+        ' stubs/update holds 44 files, 55 locales/*.pak and the main program's exe.
         Assert.Equal(100 - present.Length, fetched.Count())
         For Each file In fetched
             Assert.Equal(IO.File.ReadAllBytes(file), IO.File.ReadAllBytes(Path.Combine(Folder, Path.GetRelativePath(Served, file))))
