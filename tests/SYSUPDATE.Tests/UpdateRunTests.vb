@@ -59,9 +59,9 @@ Public Class UpdateRunTests
         For Each name In present
             Assert.Equal("own " & name, File.ReadAllText(Path.Combine(Folder, name)))
         Next
-        Dim fetched = Directory.GetFiles(Served, "*", SearchOption.AllDirectories).Where(Function(f) Not present.Contains(Path.GetFileName(f)))
+        Dim fetched = Directory.GetFiles(Served, "*", SearchOption.AllDirectories).Where(Function(f) Not present.Contains(Path.GetFileName(f))).ToArray()
         ' stubs/update holds 44 files, 55 locales/*.pak and the main program's exe.
-        Assert.Equal(100 - present.Length, fetched.Count())
+        Assert.Equal(100 - present.Length, fetched.Length)
         For Each file In fetched
             Assert.Equal(IO.File.ReadAllBytes(file), IO.File.ReadAllBytes(Path.Combine(Folder, Path.GetRelativePath(Served, file))))
         Next
