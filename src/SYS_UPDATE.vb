@@ -632,12 +632,13 @@ Public Class SYS_UPDATE
         End If
         MyModule1.進度條()
 
+        My.Computer.Network.DownloadFile(Target & "TELROBEX-MIS-SYS.exe", path & "\" & "TELROBEX-MIS-SYS.exe.new", "", "", False, 100000, True)
         If System.IO.File.Exists(path & "\" & "TELROBEX-MIS-SYS.exe") Then
             '檔案存在，執行刪除
             System.IO.File.Delete(path & "\" & "TELROBEX-MIS-SYS.exe")
         End If
         MyModule1.進度條()
-        My.Computer.Network.DownloadFile(Target & "TELROBEX-MIS-SYS.exe", path & "\" & "TELROBEX-MIS-SYS.exe")
+        System.IO.File.Move(path & "\" & "TELROBEX-MIS-SYS.exe.new", path & "\" & "TELROBEX-MIS-SYS.exe")
 
         MyModule1.進度條()
         Shell(path & "\" & "TELROBEX-MIS-SYS.exe", AppWinStyle.NormalFocus)

@@ -8,7 +8,7 @@ Public Class UpdateRunTests
     Private Const MainProgram As String = "TELROBEX-MIS-SYS"
     Private ReadOnly Folder As String = Directory.CreateTempSubdirectory("sysupdate").FullName
 
-    Private Function RunUpdater() As Integer
+    Private Function RunUpdater(Optional target As String = Nothing) As Integer
         Dim build = Path.Combine(Root, "src", "bin", New DirectoryInfo(AppContext.BaseDirectory).Parent.Name, "net48")
         For Each built In Directory.GetFiles(build)
             File.Copy(built, Path.Combine(Folder, Path.GetFileName(built)))
@@ -22,7 +22,7 @@ Public Class UpdateRunTests
                 Dim serving = server.StandardOutput.ReadLine()
                 Dim updaterStart As New ProcessStartInfo("xvfb-run", {"-a", "mono", "SYSUPDATE.exe"}) With {.WorkingDirectory = Folder}
                 updaterStart.Environment("MONO_IOMAP") = "all"
-                updaterStart.Environment("SYS_UPDATE_TARGET") = serving.Split("("c, ")"c)(1)
+                updaterStart.Environment("SYS_UPDATE_TARGET") = If(target, serving.Split("("c, ")"c)(1))
                 Using updater = Process.Start(updaterStart)
                     If Not updater.WaitForExit(60000) Then
                         updater.Kill(True)
@@ -80,6 +80,20 @@ Public Class UpdateRunTests
             Threading.Thread.Sleep(100)
         Loop
         Assert.Equal(MainProgram & " started", File.ReadAllText(log).Trim())
+    End Sub
+
+    <Fact>
+    Public Sub MainProgramIsKeptWhenItsDownloadFails()
+        ' Every other file is present, so the main program is the only fetch; nothing listens on port 1.
+        For Each file In Directory.GetFiles(Served, "*", SearchOption.AllDirectories)
+            Dim copy = Path.Combine(Folder, Path.GetRelativePath(Served, file))
+            Directory.CreateDirectory(Path.GetDirectoryName(copy))
+            IO.File.Copy(file, copy)
+        Next
+        Dim exe = Path.Combine(Folder, MainProgram & ".exe")
+        IO.File.WriteAllText(exe, "old main program")
+        RunUpdater("http://127.0.0.1:1/")
+        Assert.Equal("old main program", IO.File.ReadAllText(exe))
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
