@@ -20,7 +20,8 @@ Public Class UpdateRunTests
                 server.BeginErrorReadLine()
                 ' "Serving HTTP on 127.0.0.1 port N (http://127.0.0.1:N/) ..."
                 Dim serving = server.StandardOutput.ReadLine()
-                Dim updaterStart As New ProcessStartInfo("xvfb-run", {"-a", "mono", "SYSUPDATE.exe"}) With {.WorkingDirectory = Folder}
+                ' Without -noreset, Xvfb resets when Mono's first connection closes and may refuse its second.
+                Dim updaterStart As New ProcessStartInfo("xvfb-run", {"-a", "-s", "-noreset", "mono", "SYSUPDATE.exe"}) With {.WorkingDirectory = Folder}
                 updaterStart.Environment("MONO_IOMAP") = "all"
                 updaterStart.Environment("SYS_UPDATE_TARGET") = If(target, serving.Split("("c, ")"c)(1))
                 Using updater = Process.Start(updaterStart)
