@@ -20,7 +20,7 @@ Public Class UpdateRunTests
                 server.BeginErrorReadLine()
                 ' "Serving HTTP on 127.0.0.1 port N (http://127.0.0.1:N/) ..."
                 Dim serving = server.StandardOutput.ReadLine()
-                ' Without -noreset, Xvfb resets when Mono's first connection closes and may refuse its second.
+                ' Without -noreset (Xvfb resets when a client leaves), Mono at times found no display here.
                 Dim updaterStart As New ProcessStartInfo("xvfb-run", {"-a", "-s", "-noreset", "mono", "SYSUPDATE.exe"}) With {.WorkingDirectory = Folder}
                 updaterStart.Environment("MONO_IOMAP") = "all"
                 updaterStart.Environment("SYS_UPDATE_TARGET") = If(target, serving.Split("("c, ")"c)(1))
