@@ -651,7 +651,7 @@ Public Class SYS_UPDATE
         Dim StartTime As Date
         Dim StopTime As Double
         StartTime = Date.Now
-        StopTime = CDbl(Interval) * 1234.0
+        StopTime = Interval * 1234.0
         Do While Date.Now.Ticks - StartTime.Ticks < StopTime
             System.Windows.Forms.Application.DoEvents()
         Loop
