@@ -11,7 +11,6 @@ Public Class SYS_UPDATE
         For Each proc As Process In Process.GetProcessesByName("TELROBEX-MIS-SYS")
             proc.Kill()
         Next
-        Dim path As String = Application.StartupPath
         資料數 = 104
         Target = If(Environment.GetEnvironmentVariable("SYS_UPDATE_TARGET"), "https://updates.example/ERP/TELROBEX/")
 
